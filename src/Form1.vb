@@ -1,0 +1,45 @@
+Imports System
+
+Public Class Form1
+
+    Dim Subor As String = ""
+    Dim Cesta As String = ""
+    Private Sub GO_Click(sender As Object, e As EventArgs) Handles GO.Click
+        If (Subor = "") Then
+            MessageBox.Show("No file selected!")
+        Else
+            Dim Helper As String = ""
+
+            Helper = System.IO.Path.Combine(Application.StartupPath)
+            ' Quotes keep a path with spaces as one argument.
+            Dim Info As New ProcessStartInfo("dsk2nib", Chr(34) & Subor & Chr(34))
+            Info.WorkingDirectory = Helper
+            Info.UseShellExecute = False
+            Info.CreateNoWindow = True
+
+            ' This does not wait for the converter to exit.
+            Process.Start(Info)
+            Subor = ""
+            OpenFileDialog.FileName = ""
+            Filename.Text = "No file selected"
+
+            MessageBox.Show("File converted!")
+        End If
+    End Sub
+
+    Private Sub OPENFILE_Click(sender As Object, e As EventArgs) Handles OPENFILE.Click
+        On Error Resume Next
+        Dim i As Integer
+        Subor = ""
+        OpenFileDialog.FileName = ""
+        OpenFileDialog.ShowDialog()
+        Subor = OpenFileDialog.FileName
+        ' Scan back to the last backslash; e.g. "C:\img\a.dsk" gives i = 7, so Cesta is "C:\img\"
+        ' and the label shows "a.dsk".
+        For i = Len(Subor) To 0 Step -1
+            If (Mid(Subor, i, 1)) = "\" Then Exit For
+        Next i
+        Cesta = Mid(Subor, 1, i)
+        If Not (Subor = "") Then Filename.Text = Mid(Subor, i + 1, Len(Subor))
+    End Sub
+End Class
