@@ -17,8 +17,7 @@ Public Class Form1
             Info.UseShellExecute = False
             Info.CreateNoWindow = True
 
-            ' This does not wait for the converter to exit.
-            Process.Start(Info)
+            Process.Start(Info).WaitForExit()
             Subor = ""
             OpenFileDialog.FileName = ""
             Filename.Text = "No file selected"
@@ -34,10 +33,10 @@ Public Class Form1
         OpenFileDialog.FileName = ""
         OpenFileDialog.ShowDialog()
         Subor = OpenFileDialog.FileName
-        ' Scan back to the last backslash; e.g. "C:\img\a.dsk" gives i = 7, so Cesta is "C:\img\"
+        ' Scan back to the last folder separator (a backslash on Windows); e.g. "C:\img\a.dsk" gives i = 7, so Cesta is "C:\img\"
         ' and the label shows "a.dsk".
         For i = Len(Subor) To 0 Step -1
-            If (Mid(Subor, i, 1)) = "\" Then Exit For
+            If (Mid(Subor, i, 1)) = IO.Path.DirectorySeparatorChar Then Exit For
         Next i
         Cesta = Mid(Subor, 1, i)
         If Not (Subor = "") Then Filename.Text = Mid(Subor, i + 1, Len(Subor))
