@@ -17,12 +17,17 @@ Public Class Form1
             Info.UseShellExecute = False
             Info.CreateNoWindow = True
 
-            Process.Start(Info).WaitForExit()
+            Dim Converter As Process = Process.Start(Info)
+            Converter.WaitForExit()
             Subor = ""
             OpenFileDialog.FileName = ""
             Filename.Text = "No file selected"
 
-            MessageBox.Show("File converted!")
+            If (Converter.ExitCode = 0) Then
+                MessageBox.Show("File converted!")
+            Else
+                MessageBox.Show("Conversion failed!")
+            End If
         End If
     End Sub
 

@@ -29,11 +29,11 @@ Public Class Form1Tests
         Return Message
     End Function
 
-    Private Shared Function SelectFile(Window As Form) As String
+    Private Shared Function SelectFile(Window As Form, Optional Size As Integer = 143360) As String
         Dim Folder = Path.Combine(Path.GetTempPath(), "disk images " & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
         Dim Dsk = Path.Combine(Folder, "game.dsk")
-        File.WriteAllBytes(Dsk, New Byte(143359) {})
+        File.WriteAllBytes(Dsk, New Byte(Size - 1) {})
         Answer(Sub(Dialog)
                    Dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.Text = "").Text = Dsk
                    Dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
@@ -73,6 +73,10 @@ Public Class Form1Tests
             Assert.Equal(232960, New FileInfo(Path.ChangeExtension(Dsk, ".nib")).Length)
             Assert.Equal("No file selected", Window.Controls("Filename").Text)
             Assert.Equal("No file selected!", Click(Window, "GO"))
+            ' The converter refuses a .dsk of the wrong size.
+            Dim Truncated = SelectFile(Window, 1000)
+            Assert.Equal("Conversion failed!", Click(Window, "GO"))
+            Assert.False(File.Exists(Path.ChangeExtension(Truncated, ".nib")))
         End Using
     End Sub
 End Class
