@@ -8,12 +8,9 @@ Public Class Form1
         If (Subor = "") Then
             MessageBox.Show("No file selected!")
         Else
-            Dim Helper As String = ""
-
-            Helper = System.IO.Path.Combine(Application.StartupPath)
             ' Quotes keep a path with spaces as one argument.
             Dim Info As New ProcessStartInfo("dsk2nib", Chr(34) & Subor & Chr(34))
-            Info.WorkingDirectory = Helper
+            Info.WorkingDirectory = Application.StartupPath
             Info.UseShellExecute = False
             Info.CreateNoWindow = True
 
