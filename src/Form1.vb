@@ -9,7 +9,7 @@ Public Class Form1
             MessageBox.Show("No file selected!")
         Else
             ' Quotes keep a path with spaces as one argument.
-            Dim Info As New ProcessStartInfo("dsk2nib", Chr(34) & Subor & Chr(34))
+            Dim Info As New ProcessStartInfo("dsk2nib", ControlChars.Quote & Subor & ControlChars.Quote)
             Info.WorkingDirectory = Application.StartupPath
             Info.UseShellExecute = False
             Info.CreateNoWindow = True
